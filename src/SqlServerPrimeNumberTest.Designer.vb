@@ -132,7 +132,7 @@ Partial Class SqlServerPrimeNumberTest
         '
         Me.Local_Label.Location = New System.Drawing.Point(10, 170)
         Me.Local_Label.Name = "Local_Label"
-        Me.Local_Label.Size = New System.Drawing.Size(88, 11)
+        Me.Local_Label.Size = New System.Drawing.Size(88, 14)
         Me.Local_Label.TabIndex = 11
         Me.Local_Label.Text = "ローカル実行"
         Me.Local_Label.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -141,7 +141,7 @@ Partial Class SqlServerPrimeNumberTest
         '
         Me.Remote_Label.Location = New System.Drawing.Point(102, 170)
         Me.Remote_Label.Name = "Remote_Label"
-        Me.Remote_Label.Size = New System.Drawing.Size(88, 11)
+        Me.Remote_Label.Size = New System.Drawing.Size(88, 14)
         Me.Remote_Label.TabIndex = 13
         Me.Remote_Label.Text = "リモート実行"
         Me.Remote_Label.TextAlign = System.Drawing.ContentAlignment.MiddleRight
