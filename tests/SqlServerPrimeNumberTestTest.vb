@@ -60,18 +60,16 @@ Public Class SqlServerPrimeNumberTestTest
         Assert.False(Find(form, "Remote_Button").Enabled)
     End Sub
 
-    <Fact>
-    Public Sub Local_ShowsTheElapsedTime()
+    ''' <summary>
+    ''' ローカル実行・リモート実行 (dbo.PrimeNumber) が経過時間をラベルに書く
+    ''' </summary>
+    <Theory>
+    <InlineData("Local")>
+    <InlineData("Remote")>
+    Public Sub Run_ShowsTheElapsedTime(ByVal run As String)
         Dim form As Form = Connect()
-        Click(form, "Local_Button")
-        Assert.True(TimeSpan.TryParse(Find(form, "Local_Label").Text, Nothing))
-    End Sub
-
-    <Fact>
-    Public Sub Remote_CallsPrimeNumberAndShowsTheElapsedTime()
-        Dim form As Form = Connect()
-        Click(form, "Remote_Button")
-        Assert.True(TimeSpan.TryParse(Find(form, "Remote_Label").Text, Nothing))
+        Click(form, run & "_Button")
+        Assert.True(TimeSpan.TryParse(Find(form, run & "_Label").Text, Nothing))
     End Sub
 
 End Class
