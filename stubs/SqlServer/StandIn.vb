@@ -14,6 +14,10 @@ Public Module StandIn
     ''' CREATE ASSEMBLY で登録したことにする CLR アセンブリ
     ''' </summary>
     Private clrAssembly As Assembly
+    ''' <summary>
+    ''' LOGINACK のプログラム名とエラーのサーバー名
+    ''' </summary>
+    Const ServerName As String = "SqlServer"
 #End Region
 
 #Region "起動"
@@ -130,9 +134,9 @@ Public Module StandIn
             WriteBVarChar(w, "")
             ' LOGINACK
             w.Write(CByte(&HAD))
-            w.Write(CUShort(10 + "SqlServer".Length * 2))
+            w.Write(CUShort(10 + ServerName.Length * 2))
             w.Write(New Byte() {1, &H74, 0, 0, 4})
-            WriteBVarChar(w, "SqlServer")
+            WriteBVarChar(w, ServerName)
             w.Write(New Byte() {10, 0, 0, 0})
             WriteDone(w, 0, 0)
         End If
@@ -189,13 +193,13 @@ Public Module StandIn
     ''' </summary>
     Private Sub WriteError(ByVal w As BinaryWriter, ByVal number As Integer, ByVal severity As Byte, ByVal message As String)
         w.Write(CByte(&HAA))
-        w.Write(CUShort(14 + (message.Length + "SqlServer".Length) * 2))
+        w.Write(CUShort(14 + (message.Length + ServerName.Length) * 2))
         w.Write(number)
         w.Write(CByte(1))
         w.Write(severity)
         w.Write(CUShort(message.Length))
         w.Write(Encoding.Unicode.GetBytes(message))
-        WriteBVarChar(w, "SqlServer")
+        WriteBVarChar(w, ServerName)
         WriteBVarChar(w, "")
         w.Write(1)
         WriteDone(w, 2, 0)
