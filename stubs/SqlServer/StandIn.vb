@@ -83,7 +83,7 @@ Public Module StandIn
                 data = ReadMessage(stream, type)
             Loop
         Catch ex As Exception
-            ' 切断された
+            ' 切断された、または応答できなかった: 接続を閉じる
         Finally
             client.Close()
         End Try
