@@ -23,11 +23,12 @@ Public Class SqlServerPrimeNumberTest
         builder.InitialCatalog = "AdventureWorks"
         builder.DataSource = Server_TextBox.Text.Trim
         builder.UserID = User_TextBox.Text.Trim
-        ' Trim also removes leading and trailing spaces from the password itself.
-        builder.Password = Password_TextBox.Text.Trim
+        builder.Password = Password_TextBox.Text
+        ' 接続済みなら閉じてからつなぎ直す
+        cn.Close()
         cn.ConnectionString = builder.ConnectionString
-        ' If Open throws, the lines below are skipped, so both run buttons stay disabled as set in
-        ' the designer.
+        ' If Open throws, the lines below are skipped, so the run buttons are left as they were
+        ' (disabled as set in the designer until a connection succeeds).
         cn.Open()
 
         ' 接続できたら各ボタン押下可能

@@ -50,6 +50,8 @@ Public Class SqlServerPrimeNumberTestTest
     <Fact>
     Public Sub Connect_EnablesBothRunButtonsOnlyWithTheLogin()
         Dim form As Form = Connect()
+        ' つながったまま、もう一度接続できる
+        Click(form, "Connection_Button")
         Assert.True(Find(form, "Local_Button").Enabled)
         Assert.True(Find(form, "Remote_Button").Enabled)
 
