@@ -5,7 +5,7 @@ Public Class SqlServerPrimeNumberTest
 #Region "メンバ変数"
     Private cn As New SqlConnection
     ''' <summary>
-    ''' The sieve marks indices 2 to LimitCount - 1; the array's upper bound of 100000000 is one
+    ''' The sieve marks indices 2 to LimitCount - 1; the array's upper bound, LimitCount, is one
     ''' above the highest index used.
     ''' </summary>
     Const LimitCount As Integer = 100000000
@@ -104,7 +104,7 @@ Public Class SqlServerPrimeNumberTest
     ''' <param name="sieve">素数でない数をTrueとする配列</param>
     Private Shared Sub theSieveOfEratosthenes(ByRef sieve() As Boolean)
         ' 各indexの場所をfalse(0)で初期化
-        sieve = New Boolean(100000000) {}
+        sieve = New Boolean(LimitCount) {}
 
         Dim i2 As Integer
 
